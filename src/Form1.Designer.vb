@@ -462,6 +462,7 @@ Partial Class Form1
         Me.MaximumSize = New System.Drawing.Size(1002, 629)
         Me.MinimumSize = New System.Drawing.Size(1002, 629)
         Me.Name = "Form1"
+        Me.ShowInTaskbar = False
         Me.Text = ":: WIFI Monitor 4 Win (WM4W)  1.1.0.0 :: - by monitor-wifi.example - @autor_ejemplo "
         Me.StatusStrip1.ResumeLayout(False)
         Me.StatusStrip1.PerformLayout()
