@@ -27,11 +27,11 @@ Public Class Form1Tests
                 Assert.True(f.NotifyIcon1.Visible)
                 Assert.Equal("WM4W > by monitor-wifi.example", f.NotifyIcon1.Text)
                 Assert.Equal("Salir", f.NotifyIcon1.ContextMenuStrip.Items(0).Text)
-                Assert.Equal(p.LogPath, p.EnUI(Function() f.TextBoxLogPath.Text))
+                Assert.Equal(Programa.LogPath, p.EnUI(Function() f.TextBoxLogPath.Text))
                 Assert.Equal(60000D, p.EnUI(Function() f.NumericUpDownInterval.Value))
                 Assert.Equal({"127.0.0.1", "127.0.0.2", "127.0.0.3", "127.0.0.4"},
                              p.EnUI(Function() {f.TextBoxPing1.Text, f.TextBoxPing2.Text, f.TextBoxPing3.Text, f.TextBoxPing4.Text}))
-                Assert.True(Directory.Exists(Path.GetDirectoryName(p.LogPath)))
+                Assert.True(Directory.Exists(Path.GetDirectoryName(Programa.LogPath)))
                 Assert.True(f.Timer1.Enabled)
                 Assert.Equal(60000, f.Timer1.Interval)
                 Assert.True(p.EnUI(Function() f.CheckBoxStartup.Checked))
@@ -54,7 +54,7 @@ Public Class Form1Tests
         Using p As New Programa({"", "", "", ""})
             p.Tick()
             Assert.Equal("Estado de Internet: Sin conexión a Internet", p.EnUI(Function() p.Form.LabelInternetStatus.Text))
-            Assert.Contains("Sin conexión a internet (4 ips establecidas han fallado)", File.ReadAllText(p.LogPath))
+            Assert.Contains("Sin conexión a internet (4 ips establecidas han fallado)", File.ReadAllText(Programa.LogPath))
         End Using
     End Sub
 
@@ -66,7 +66,7 @@ Public Class Form1Tests
             Ip("link set dev Wi-Fi down")
             p.Tick()
             Assert.Equal("Estado del adaptador: Adaptador reactivado correctamente.", p.EnUI(Function() p.Form.LabelAdapterStatus.Text))
-            Dim log As String = File.ReadAllText(p.LogPath)
+            Dim log As String = File.ReadAllText(Programa.LogPath)
             Assert.Contains("Encontrado adaptador: Wi-Fi, NetEnabled: True", log)
             Assert.Contains("Adaptador deshabilitado. Intentando reactivarlo vía WMI... (Wi-Fi)", log)
             Assert.Contains("Adaptador reactivado correctamente mediante WMI.", log)
@@ -146,9 +146,9 @@ Public Class Form1Tests
     Public Sub LogEvent_AppendsToTheFileAndTheViewerAndTickReloadsIt()
         Using p As New Programa()
             Task.Run(Sub() p.Llamar("LogEvent", "Evento de prueba")).Wait()
-            Assert.Matches("^.+: Evento de prueba\r?\n$", File.ReadAllText(p.LogPath))
+            Assert.Matches("^.+: Evento de prueba\r?\n$", File.ReadAllText(Programa.LogPath))
             Assert.Contains(": Evento de prueba", p.EnUI(Function() p.Form.TextBoxLogViewer.Text))
-            File.AppendAllText(p.LogPath, "Línea añadida fuera" & Environment.NewLine)
+            File.AppendAllText(Programa.LogPath, "Línea añadida fuera" & Environment.NewLine)
             p.Tick()
             Assert.Contains("Línea añadida fuera", p.EnUI(Function() p.Form.TextBoxLogViewer.Text))
         End Using
@@ -218,7 +218,7 @@ Public Class Form1Tests
             Assert.Equal(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "WiFiLog.txt"), p.EnUI(Function() p.Form.TextBoxLogPath.Text))
             ' Solo "Guardar opciones" cambia la ruta del log
             Task.Run(Sub() p.Llamar("LogEvent", "Sigue en el log anterior")).Wait()
-            Assert.Contains("Sigue en el log anterior", File.ReadAllText(p.LogPath))
+            Assert.Contains("Sigue en el log anterior", File.ReadAllText(Programa.LogPath))
         End Using
     End Sub
 
@@ -227,7 +227,7 @@ Public Class Form1Tests
         Using p As New Programa()
             Task.Run(Sub() p.Llamar("LogEvent", "Evento de prueba")).Wait()
             Assert.Equal("Log Borrado", p.PulsarConDialogo(Sub() p.Form.ButtonClearLog.PerformClick()))
-            Assert.Equal("", File.ReadAllText(p.LogPath))
+            Assert.Equal("", File.ReadAllText(Programa.LogPath))
             Assert.Equal("", p.EnUI(Function() p.Form.TextBoxLogViewer.Text))
         End Using
     End Sub
@@ -236,7 +236,7 @@ Public Class Form1Tests
     Public Sub ClearLog_WarnsWhenTheFileDoesNotExist()
         Using p As New Programa()
             Assert.Equal("Error", p.PulsarConDialogo(Sub() p.Form.ButtonClearLog.PerformClick()))
-            Assert.False(File.Exists(p.LogPath))
+            Assert.False(File.Exists(Programa.LogPath))
         End Using
     End Sub
 
