@@ -213,8 +213,12 @@ Public Class Form1Tests
     <Fact>
     Public Sub Browse_PutsTheChosenFolderInTheLogPathBox()
         Using p As New Programa()
-            Dim titulo As String = p.PulsarConDialogo(Sub() p.Form.ButtonBrowseLogPath.PerformClick(),
-                Sub(dialogo) dialogo.Controls.OfType(Of TreeView)().First().SelectedNode = dialogo.Controls.OfType(Of TreeView)().First().Nodes(0))
+            ' Se elige la primera carpeta del árbol del diálogo (el escritorio)
+            p.PulsarConDialogo(Sub() p.Form.ButtonBrowseLogPath.PerformClick(),
+                               Sub(dialogo)
+                                   Dim arbol As TreeView = dialogo.Controls.OfType(Of TreeView)().First()
+                                   arbol.SelectedNode = arbol.Nodes(0)
+                               End Sub)
             Assert.Equal(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "WiFiLog.txt"), p.EnUI(Function() p.Form.TextBoxLogPath.Text))
             ' Solo "Guardar opciones" cambia la ruta del log
             Task.Run(Sub() p.Llamar("LogEvent", "Sigue en el log anterior")).Wait()
