@@ -27,7 +27,7 @@ Namespace System.Management
                     ' NetEnabled es el bit IFF_UP de la interfaz (administrativamente activa)
                     Dim flags As Integer = Convert.ToInt32(File.ReadAllText($"/sys/class/net/{name}/flags").Trim(), 16)
                     results.Add(New ManagementObject(New Dictionary(Of String, Object) From {
-                        {"Name", name}, {"NetConnectionID", name}, {"NetEnabled", (flags And 1) = 1}}))
+                        {"Name", name}, {"NetEnabled", (flags And 1) = 1}}))
                 End If
             ElseIf query.EndsWith("FROM MSNdis_80211_ReceivedSignalStrength") Then
                 Dim dbm As String = Environment.GetEnvironmentVariable("WIFI_SIGNAL_DBM")
