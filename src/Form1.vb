@@ -25,6 +25,7 @@ Public Class Form1
     Dim previousBytesSent As Long = -1
     Dim previousBytesReceived As Long = -1
     Dim Primeravez As Integer = 1
+    Dim chequeoEnCurso As Boolean = False
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         NotifyIcon1.Visible = True
@@ -163,6 +164,9 @@ Public Class Form1
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         ' Realizar chequeos sin bloquear la UI
+        ' Si el chequeo anterior aún no ha terminado, se salta este tick
+        If chequeoEnCurso Then Return
+        chequeoEnCurso = True
         Task.Run(Sub()
                      ' Realizar todas las operaciones de verificación en un hilo separado
                      internetStatus = CheckInternetConnection()
@@ -213,7 +217,7 @@ Public Class Form1
                                    ' Llamar a la función para actualizar el contenido del log en pantalla
                                    LoadLogToTextBox()
                                End Sub)
-                 End Sub)
+                 End Sub).ContinueWith(Sub(tarea) chequeoEnCurso = False)
     End Sub
 
     Private Sub NotifyIcon1_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles NotifyIcon1.MouseDoubleClick

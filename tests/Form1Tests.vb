@@ -64,11 +64,15 @@ Public Class Form1Tests
             p.Tick()
             Assert.Equal("Estado del adaptador: Adaptador funcionando correctamente", p.EnUI(Function() p.Form.LabelAdapterStatus.Text))
             Ip("link set dev Wi-Fi down")
+            ' El tick que llega con el chequeo aún en curso se salta: una sola reactivación
+            p.Llamar("Timer1_Tick", p.Form.Timer1, EventArgs.Empty)
             p.Tick()
             Assert.Equal("Estado del adaptador: Adaptador reactivado correctamente.", p.EnUI(Function() p.Form.LabelAdapterStatus.Text))
             Dim log As String = File.ReadAllText(Programa.LogPath)
             Assert.Contains("Encontrado adaptador: Wi-Fi, NetEnabled: True", log)
-            Assert.Contains("Adaptador deshabilitado. Intentando reactivarlo vía WMI... (Wi-Fi)", log)
+            Dim deshabilitado As String = "Adaptador deshabilitado. Intentando reactivarlo vía WMI... (Wi-Fi)"
+            Assert.Contains(deshabilitado, log)
+            Assert.Equal(log.IndexOf(deshabilitado), log.LastIndexOf(deshabilitado))
             Assert.Contains("Adaptador reactivado correctamente mediante WMI.", log)
             Assert.True(WiFiActivo())
         End Using
