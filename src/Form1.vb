@@ -148,6 +148,8 @@ Public Class Form1
     Private Sub ButtonSaveLogPath_Click(sender As Object, e As EventArgs) Handles ButtonSaveLogPath.Click
         ' Actualizar las variables con los valores de los controles UI
         logFilePath = TextBoxLogPath.Text
+        ' Crear la carpeta del log si no existe
+        Directory.CreateDirectory(IO.Path.GetDirectoryName(IO.Path.GetFullPath(logFilePath)))
         supervisionInterval = CInt(NumericUpDownInterval.Value)
         Timer1.Interval = supervisionInterval
 

@@ -204,6 +204,9 @@ Public Class Form1Tests
                    End Sub)
             Assert.Equal("Configuración", p.PulsarConDialogo(Sub() p.Form.ButtonSaveLogPath.PerformClick()))
             Assert.Equal(30000, p.Form.Timer1.Interval)
+            ' Guardar crea la carpeta del nuevo log
+            Task.Run(Sub() p.Llamar("LogEvent", "En el log nuevo")).Wait()
+            Assert.Contains("En el log nuevo", File.ReadAllText(otroLog))
         End Using
         Using p As New Programa(escribirConfig:=False)
             Assert.Equal(otroLog, p.EnUI(Function() p.Form.TextBoxLogPath.Text))
