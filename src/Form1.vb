@@ -133,6 +133,7 @@ Public Class Form1
                     LEstado.Text = "Estado > La aplicación ya no se cargará al iniciar Windows"
                 End If
             End If
+            key.Close()
         Catch ex As Exception
             MessageBox.Show($"Error al modificar el registro: {ex.Message}", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -256,21 +257,22 @@ Public Class Form1
 
     Private Function CheckInternetConnection() As String
         Try
-            Dim pingSender As New Ping()
-            ' Addresses are tried in list order and the first successful reply wins, so the order
-            ' sets priority. An address that throws, such as an empty one, is skipped.
-            For Each address As String In pingAddresses
-                Try
-                    ' Each Send can wait up to the Ping default timeout, so several unreachable
-                    ' addresses add up to a long check.
-                    Dim reply As PingReply = pingSender.Send(address) ' Se envía el ping a la IP
-                    If reply.Status = IPStatus.Success Then 'si responde con tiempos se entiende
-                        Return $"Conexión establecida con {address}"
-                    End If
-                Catch
-                    ' Ignorar el error actual y pasar a la siguiente IP
-                End Try
-            Next
+            Using pingSender As New Ping()
+                ' Addresses are tried in list order and the first successful reply wins, so the order
+                ' sets priority. An address that throws, such as an empty one, is skipped.
+                For Each address As String In pingAddresses
+                    Try
+                        ' Each Send can wait up to the Ping default timeout, so several unreachable
+                        ' addresses add up to a long check.
+                        Dim reply As PingReply = pingSender.Send(address) ' Se envía el ping a la IP
+                        If reply.Status = IPStatus.Success Then 'si responde con tiempos se entiende
+                            Return $"Conexión establecida con {address}"
+                        End If
+                    Catch
+                        ' Ignorar el error actual y pasar a la siguiente IP
+                    End Try
+                Next
+            End Using
 
             ' This point is reached only when every address failed or threw, and it logs on every
             ' such check.
@@ -331,6 +333,8 @@ Public Class Form1
             ' Leer la salida
             Dim output As String = netshProcess.StandardOutput.ReadToEnd()
             netshProcess.WaitForExit()
+            netshProcess.StandardOutput.Close()
+            netshProcess.Dispose()
 
             Debug.WriteLine("=== SALIDA COMPLETA ===")
             Debug.WriteLine(output)
