@@ -524,7 +524,6 @@ Public Class Form1
         TextBoxLogPath.SelectionStart = 0
         TextBoxLogPath.SelectionLength = 0
 
-        Dim adapterEstado As String = If(CheckBoxDisableReactivation.Checked, "Deshabilitada", "Habilitada")
         ' NotifyIcon.Text must stay within 63 characters, so the composed tooltip has to stay
         ' short.
         NotifyIcon1.Text = $"WM4W > Intensidad: {Porcentaje.Text} - Down: {LabelDownloadSpeed.Text}"
