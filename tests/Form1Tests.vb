@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Microsoft.Win32
 
-' Una prueba por tarea de Form1 (../shared/JOBS.md), y sus ramas de error. Se ejecutan con
+' Una prueba por tarea de Form1, y sus ramas de error. Se ejecutan con
 ' stubs/run, dentro del espacio de red del adaptador "Wi-Fi" de pruebas (stubs/wifi).
 Public Class Form1Tests
     Const rutaRun As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
